@@ -7,7 +7,7 @@ Imports System.Security.Cryptography
 <ComClass()> _
 Public Class Crypto
 
-    Public Overloads Function Encryptdata(ByVal ClearText) As String
+    Public Overloads Function Encryptdata(ByVal ClearText As String) As String
         'Declare the password
         Dim Passkey As String = "<ENCRYPTION_PASSKEY>"
         Dim KeyLen As Integer = 24
@@ -75,7 +75,7 @@ Public Class Crypto
         csDecrypt.FlushFinalBlock()
         ' Read the stream
         memStream.Position = 0
-        Dim outStream(memStream.Length) As Byte
+        Dim outStream(memStream.Length - 1) As Byte
         memStream.Read(outStream, 0, memStream.Length)
         'tidy up
         csDecrypt.Close()
