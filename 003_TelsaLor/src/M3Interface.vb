@@ -22,7 +22,7 @@ Public Class M3Interface
             _M3System.Load(My.Settings.M3DSN, 0)
             ' The user name and password are kept encrypted in settings and decrypted only for
             ' this call.
-            Dim CurrentUser As Entity = _M3System.Login(Crypto.Decrypt(My.Settings.M3UserName), Crypto.Decrypt(My.Settings.M3Password))
+            Dim CurrentUser As Entity = _M3System.Login(New Crypto().DecryptData(My.Settings.M3UserName), New Crypto().DecryptData(My.Settings.M3Password))
             If CurrentUser Is Nothing Then
                 _M3System = Nothing
             Else
