@@ -28,8 +28,8 @@ Public Class Crypto
         Dim memStream As New MemoryStream()
         Dim csEncypt As New CryptoStream(memStream, EncryptorTransform, CryptoStreamMode.Write)
         'start Encryption by writing the data.
-        Dim inData(ClearText.Length) As Byte
-        encoder.GetBytes(ClearText, 0, ClearText.Length, inData, 0)
+        Dim inData(Encoding.UTF8.GetByteCount(ClearText)) As Byte
+        Encoding.UTF8.GetBytes(ClearText, 0, ClearText.Length, inData, 0)
         csEncypt.Write(inData, 0, inData.Length)
         csEncypt.FlushFinalBlock()
         memStream.Position = 0
@@ -81,7 +81,7 @@ Public Class Crypto
         csDecrypt.Close()
         memStream.Close()
         'Convert the outStream to string
-        DecryptData = Trim(encoder.GetString(outStream, 0, outStream.Length))
+        DecryptData = Trim(Encoding.UTF8.GetString(outStream, 0, outStream.Length))
         'Remove the trailing null char.
         DecryptData = Left(DecryptData, Len(DecryptData) - 1)
     End Function

@@ -12,5 +12,6 @@ Public Class CryptoTests
     Public Sub DecryptDataGivesTheSameTextBack()
         Dim cipherText As String = New Crypto().Encryptdata("m3admin")
         Assert.Equal("m3admin", New Crypto().DecryptData(cipherText))
+        Assert.Equal("Zoë Müller", New Crypto().DecryptData(New Crypto().Encryptdata("Zoë Müller")))
     End Sub
 End Class
