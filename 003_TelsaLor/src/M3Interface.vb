@@ -558,12 +558,15 @@ Public Class M3Interface
             ' Reached when the company lookup or the creator fails, or when a value such as
             ' the hire date cannot be converted.
             m_Status = ""
-            If EmpCreator.LastError <> "" Then m_Status = m_Status & EmpCreator.LastError & " " & ex.Message & " " & ex.ToString
+            If Not EmpCreator Is Nothing AndAlso EmpCreator.LastError <> "" Then m_Status = m_Status & EmpCreator.LastError & " " & ex.Message & " " & ex.ToString
+            If m_Status = "" Then m_Status = ex.Message & " " & ex.ToString
             Try
-                ' Looks up any employee stored under the creator's ID. A failed lookup or
-                ' delete is ignored.
-                Dim e As Employee = Co.Employees(EmpCreator.ID)
-                e.Delete()
+                ' Looks up the new employee, if one was created, under the creator's ID. A
+                ' failed lookup or delete is ignored.
+                If Not Emp Is Nothing Then
+                    Dim e As Employee = Co.Employees(EmpCreator.ID)
+                    e.Delete()
+                End If
             Catch xx As Exception
             End Try
             Return m_Status

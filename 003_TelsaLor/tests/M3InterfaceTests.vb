@@ -97,6 +97,11 @@ Public Class M3InterfaceTests
         Dim EFEmployee As FenbeVex.Employee = NewHire()
         EFEmployee.HRInformation.EmployeeID = "1"
         Assert.StartsWith("Employee ID already on file; Company ACME, employee 1; ", Hire(EFEmployee))
+
+        ' A hire that fails before creation leaves the employee on file under that ID alone.
+        EFEmployee.HRInformation.HireDate = "not a date"
+        Assert.Contains("""not a date""", Hire(EFEmployee))
+        Assert.Equal("Hart", CType(_session.GetM3Company("ACME").Employees("1"), Employee).lastname)
     End Sub
 
     <Fact>
