@@ -124,6 +124,7 @@ Namespace MILLEMPLOYEELib
     End Class
 
     Public Class EEdu
+        Inherits MILLSYSTEMLib.Entity
         Public Property degree As String
         Public Property notes As String
         Public Property school As String

@@ -245,13 +245,13 @@ Public Class M3Interface
             End With
             Try
                 ' If creation throws, Emp stays Nothing and every post-creation step below is
-                ' skipped.
+                ' skipped, unless only the ACA status record failed.
                 Emp = EmpCreator.CreateEmployee()
             Catch ex As Exception
                 ' This error text is not added to the status, so the result can stay
-                ' "Success".
+                ' "Success". The employee was created, so the steps below still run for it.
                 If EmpCreator.LastError.ToUpper.Contains("UNABLE TO ADD ACA STATUS RECORD") Then
-                    'Do Nothing
+                    Emp = Co.Employees(EmpCreator.ID)
                 Else
                     If m_Status = "Success" Then m_Status = ""
                     m_Status = m_Status & EmpCreator.LastError & "; " & EmpCreator.LastErrorExtended & "; "
@@ -411,6 +411,7 @@ Public Class M3Interface
                                 .school = EFSchool.SchoolName
                                 .years = EFSchool.DateStart & "-" & EFSchool.DateEnd
                             End With
+                            M3School.SaveChanges()
                         End If
                     Next
 
@@ -435,6 +436,8 @@ Public Class M3Interface
                     End If
                     ' Only these two company codes are marked ineligible for 401k.
                     If Emp.co = "ORLA" Or Emp.co = "CAPC" Then Emp.ee401kStatus = "Ineligible"
+                    ' Saves the seniority date and 401k status, set after the first save.
+                    Emp.SaveChanges()
 
                     ' Only the BASE rate (any case) is changed. "Location" takes the mapped
                     ' value. "Department" and "Position" take the employee's first department
@@ -548,6 +551,7 @@ Public Class M3Interface
                 m_Status = ""
                 If Emp.LastError <> "" Then m_Status = m_Status & Emp.LastError & " " & ex.Message & " " & ex.ToString
                 If Not dd Is Nothing AndAlso dd.LastError <> "" Then m_Status = m_Status & dd.LastError & " " & dd.LastErrorExtended & " " & ex.Message & " " & ex.ToString
+                If m_Status = "" Then m_Status = ex.Message & " " & ex.ToString
                 ' Rolls back the new employee, together with whatever children were already
                 ' saved under it.
                 Emp.Delete()
