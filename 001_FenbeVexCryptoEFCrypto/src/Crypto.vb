@@ -15,38 +15,36 @@ Public Class Crypto
         Dim KeyBytes(Passkey.Length) As Byte
         'hash the key into the memory space
         Dim hash As New System.Security.Cryptography.SHA1CryptoServiceProvider()
-        Dim KEy(KeyLen - 1) As Byte
+        Dim Key(KeyLen - 1) As Byte
         Dim IV As Byte() = {1, 2, 3, 4, 5, 6, 7, 8}
         Dim encoder As New System.Text.ASCIIEncoding()
         encoder.GetBytes(Passkey, 0, Passkey.Length, KeyBytes, 0)
         Dim data As Byte() = hash.ComputeHash(KeyBytes)
         For i As Integer = 0 To KeyLen - 1
-            KEy(i) = data(i Mod data.Length)
+            Key(i) = data(i Mod data.Length)
         Next
         Dim TripleDES As New System.Security.Cryptography.TripleDESCryptoServiceProvider()
-        Dim EncryptorTransform As ICryptoTransform = TripleDES.CreateEncryptor(KEy, IV)
+        Dim EncryptorTransform As ICryptoTransform = TripleDES.CreateEncryptor(Key, IV)
         Dim memStream As New MemoryStream()
-        Dim csEncypt As New CryptoStream(memStream, EncryptorTransform, CryptoStreamMode.Write)
+        Dim csEncrypt As New CryptoStream(memStream, EncryptorTransform, CryptoStreamMode.Write)
         'start Encryption by writing the data.
         Dim inData(Encoding.UTF8.GetByteCount(ClearText)) As Byte
         Encoding.UTF8.GetBytes(ClearText, 0, ClearText.Length, inData, 0)
-        csEncypt.Write(inData, 0, inData.Length)
-        csEncypt.FlushFinalBlock()
+        csEncrypt.Write(inData, 0, inData.Length)
+        csEncrypt.FlushFinalBlock()
         memStream.Position = 0
         ' Read the Stream
         Dim outData(memStream.Length) As Byte
         memStream.Read(outData, 0, memStream.Length)
         'tidy up
-        csEncypt.Close()
+        csEncrypt.Close()
         memStream.Close()
         'Convert to string
-        Dim CypherTexts As String = System.Convert.ToBase64String(outData)
-        Encryptdata = CypherTexts
-        Exit Function
+        Encryptdata = System.Convert.ToBase64String(outData)
     End Function
 
     Public Overloads Function DecryptData(ByVal CypherTexts As String) As String
-        'Covert the string to an Array of bytes
+        'Convert the string to an Array of bytes
         Dim inStream() As Byte
         inStream = Convert.FromBase64String(CypherTexts)
         'Declare a password
@@ -58,16 +56,16 @@ Public Class Crypto
         Dim hash As New System.Security.Cryptography.SHA1CryptoServiceProvider()
         Dim encoder As New System.Text.ASCIIEncoding()
         encoder.GetBytes(Passkey, 0, Passkey.Length, KeyBytes, 0)
-        Dim KEy(KeyLen - 1) As Byte
+        Dim Key(KeyLen - 1) As Byte
         Dim IV As Byte() = {1, 2, 3, 4, 5, 6, 7, 8}
         Dim data As Byte() = hash.ComputeHash(KeyBytes)
         For i As Integer = 0 To KeyLen - 1
-            KEy(i) = data(i Mod data.Length)
+            Key(i) = data(i Mod data.Length)
         Next
         'Create a TripleDES object
         Dim TripleDES As New System.Security.Cryptography.TripleDESCryptoServiceProvider()
         'Set the TripleDES algorithm
-        Dim DecryptorTransform As ICryptoTransform = TripleDES.CreateDecryptor(KEy, IV)
+        Dim DecryptorTransform As ICryptoTransform = TripleDES.CreateDecryptor(Key, IV)
         'start decryption 
         Dim memStream As New MemoryStream()
         Dim csDecrypt As New CryptoStream(memStream, DecryptorTransform, CryptoStreamMode.Write)
