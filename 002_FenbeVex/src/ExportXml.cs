@@ -881,7 +881,7 @@ namespace FenbeVex
         }
     }
 
-    #region Employee
+    #region ExportedEmployees
     /// <summary>
     /// Root type for the standard export. The element name set here must match the root of every
     /// file read through DeserializeXML.
@@ -940,8 +940,7 @@ namespace FenbeVex
 
             // The cast cannot fail for a successful call, because the serializer was created for
             // exactly this type.
-            ExportedEmployees employeeRecord = (ExportedEmployees)ser.Deserialize(strReader);
-            return employeeRecord;
+            return (ExportedEmployees)ser.Deserialize(strReader);
         }
     }
     #endregion
