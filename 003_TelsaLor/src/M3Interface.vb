@@ -106,7 +106,7 @@ Public Class M3Interface
             ' keeps the company default.
             EmpCreator.ApplyDefaults()
             With EmpCreator
-                'things that will be set by default when the empolyee record is created based off M3 settings. These will override defaults.
+                'things that will be set by default when the employee record is created based off M3 settings. These will override defaults.
                 If Not String.IsNullOrEmpty(EFEmployee.HRInformation.EmployeeID) Then .ID = EFEmployee.HRInformation.EmployeeID
                 If Not EFEmployee.PostalAddressInformation Is Nothing Then
                     .address1 = EFEmployee.PostalAddressInformation.AddressStreet1
@@ -295,7 +295,7 @@ Public Class M3Interface
                         'Ethnicity
                         '  ethnicity field is a single character
                         '  M3 value of T if two or more are indicated
-                        '  Singe values include:
+                        '  Single values include:
                         '   B - Black
                         '   H - Hispanic
                         '   A - Asian
@@ -373,7 +373,7 @@ Public Class M3Interface
                     Next
 
                     'DirectDeposits --can contain up to 999 - only add those that have an account number
-                    Dim x As Integer = 0
+                    Dim NextSequence As Integer = 0
                     For Each EFDirDep As FenbeVex.DepositAccount In EFEmployee.DirectDepositAccounts
                         ' An account with no account number or no routing number is skipped.
                         If Not String.IsNullOrEmpty(EFDirDep.AccountNumber) AndAlso Not String.IsNullOrEmpty(EFDirDep.RoutingNumber) Then
@@ -383,18 +383,18 @@ Public Class M3Interface
                                 .checking = IIf(EFDirDep.AccountType = "Checking", 1, 0)
                                 .transit = EFDirDep.RoutingNumber
                                 ' "All" accounts always get sequence 99 and 100 percent. Other
-                                ' accounts are numbered 0, 1, 2 in input order, and x advances
-                                ' only for them. Example: Partial, All, Partial gives 0, 99,
-                                ' 1.
+                                ' accounts are numbered 0, 1, 2 in input order, and
+                                ' NextSequence advances only for them. Example: Partial, All,
+                                ' Partial gives 0, 99, 1.
                                 If EFDirDep.DepositType = "All" Then
                                     .sequence = 99
                                     .amount = 100 'set everything not distributed to the last d/d to the amount only if the amount value if null (all)
                                     .amountCode = "%"
                                 Else 'Not All
-                                    .sequence = x 'up to 999
+                                    .sequence = NextSequence 'up to 999
                                     .amount = EFDirDep.DepositAmount
                                     .amountCode = ""
-                                    x += 1
+                                    NextSequence += 1
                                 End If
                             End With
                             dd.SaveChanges()
@@ -469,20 +469,19 @@ Public Class M3Interface
                     End If
 
                     'Rates
-                    Dim g1 As Boolean = False
-                    Dim g2 As Boolean = False
+                    Dim HasRateCode1 As Boolean = False
+                    Dim HasRateCode2 As Boolean = False
 
                     ' Extra rates are added only if the company defines rate codes "1" and
                     ' "2".
-                    Dim RateCodes As MILLSYSTEMLib.GenericCollection = Co.RateCodes
-                    For Each code As CRateCodes In RateCodes
-                        If code.rateCode = "1" Then g1 = True
-                        If code.rateCode = "2" Then g2 = True
+                    For Each code As CRateCodes In Co.RateCodes
+                        If code.rateCode = "1" Then HasRateCode1 = True
+                        If code.rateCode = "2" Then HasRateCode2 = True
                     Next
 
                     ' PayRateTwo goes to rate code 1 with the second department and position
                     ' codes. PayRateThree goes to rate code 2 with the third codes.
-                    If g1 And Not String.IsNullOrEmpty(EFEmployee.HRInformation.PayRateTwo) Then
+                    If HasRateCode1 And Not String.IsNullOrEmpty(EFEmployee.HRInformation.PayRateTwo) Then
                         Dim Rate1 As ERate = Emp.Rates.NewItem
                         With Rate1
                             .rateCode = "1"
@@ -515,7 +514,7 @@ Public Class M3Interface
                         End With
                     End If
 
-                    If g2 And Not String.IsNullOrEmpty(EFEmployee.HRInformation.PayRateThree) Then
+                    If HasRateCode2 And Not String.IsNullOrEmpty(EFEmployee.HRInformation.PayRateThree) Then
                         Dim Rate2 As ERate = Emp.Rates.NewItem
                         With Rate2
                             .rateCode = "2"
