@@ -564,12 +564,8 @@ Public Class M3Interface
             If Not EmpCreator Is Nothing AndAlso EmpCreator.LastError <> "" Then m_Status = m_Status & EmpCreator.LastError & " " & ex.Message & " " & ex.ToString
             If m_Status = "" Then m_Status = ex.Message & " " & ex.ToString
             Try
-                ' Looks up the new employee, if one was created, under the creator's ID. A
-                ' failed lookup or delete is ignored.
-                If Not Emp Is Nothing Then
-                    Dim e As Employee = Co.Employees(EmpCreator.ID)
-                    e.Delete()
-                End If
+                ' Rolls back the new employee, if one was created. A failed delete is ignored.
+                If Not Emp Is Nothing Then Emp.Delete()
             Catch xx As Exception
             End Try
             Return m_Status
